@@ -25,6 +25,21 @@ Module ModMain
     Public dsFolderList As New DataSet
 
     ''' <summary>
+    ''' The command bars that FindCommandBarObj searches, set by the caller before the search.
+    ''' </summary>
+    Public CommandBarsObj As Office.CommandBars
+
+    ''' <summary>
+    ''' Finds a command bar of CommandBarsObj by name; Nothing when there is none.
+    ''' </summary>
+    Public Function FindCommandBarObj(ByVal Name As String) As Office.CommandBar
+        For Each objCommandBar As Office.CommandBar In CommandBarsObj
+            If objCommandBar.Name = Name Then Return objCommandBar
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
     ''' Builds a backslash path by walking Parent upward and prepending each name. It stops at the
     ''' first error, which is how the top of the hierarchy is detected.
     ''' </summary>
