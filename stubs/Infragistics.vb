@@ -331,8 +331,7 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>The value the row was loaded with; DBNull for a row added since.</summary>
         Public ReadOnly Property OriginalValue As Object
             Get
-                Dim loaded As DataRow = TryCast(cell.OwningRow.Tag, DataRow)
-                Return If(loaded Is Nothing, DBNull.Value, loaded(cell.OwningColumn.Name))
+                Return If(cell.Tag, DBNull.Value)
             End Get
         End Property
     End Class
@@ -344,10 +343,10 @@ Namespace Infragistics.Win.UltraWinGrid
             Me.grid = Grid
         End Sub
 
-        ''' <summary>The rows, without the add-new row.</summary>
+        ''' <summary>The rows, without the add-new row (the last).</summary>
         Public ReadOnly Property Count As Integer
             Get
-                Return grid.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow)
+                Return grid.Rows.Count - 1
             End Get
         End Property
     End Class
@@ -393,7 +392,8 @@ Namespace Infragistics.Win.UltraWinGrid
         Inherits UserControl
         Implements ISupportInitialize
 
-        Public ReadOnly Grid As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToDeleteRows = False}
+        ''' <summary>The grid shown; its last row is the add-new row, which becomes a row of its own once it holds a value.</summary>
+        Public ReadOnly Grid As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False}
         Public ReadOnly DisplayLayout As UltraGridLayout
         Public ReadOnly Rows As RowsCollection
         Public UseOsThemes As DefaultableBoolean
@@ -415,22 +415,20 @@ Namespace Infragistics.Win.UltraWinGrid
                                                RaiseEvent InitializeRow(Me, New InitializeRowEventArgs(New UltraGridRow(Me, Grid.Rows(index))))
                                            Next
                                        End Sub
-            AddHandler Grid.CellValueChanged, Sub(sender, e) If e.RowIndex >= 0 Then RaiseEvent AfterCellUpdate(Me, New CellEventArgs(New UltraGridCell(Grid(e.ColumnIndex, e.RowIndex))))
+            AddHandler Grid.CellEndEdit, Sub(sender, e)
+                                             RaiseEvent AfterCellUpdate(Me, New CellEventArgs(New UltraGridCell(Grid(e.ColumnIndex, e.RowIndex))))
+                                             If e.RowIndex = Grid.Rows.Count - 1 AndAlso Grid.Rows(e.RowIndex).Cells.Cast(Of DataGridViewCell)().Any(Function(c) c.Value IsNot Nothing AndAlso c.Value.ToString() <> "") Then Grid.Rows.Add()
+                                         End Sub
             AddHandler Grid.CellContentClick, Sub(sender, e)
                                                   If e.RowIndex >= 0 AndAlso TypeOf Grid.Columns(e.ColumnIndex) Is DataGridViewButtonColumn Then
                                                       RaiseEvent ClickCellButton(Me, New CellEventArgs(New UltraGridCell(Grid(e.ColumnIndex, e.RowIndex))))
                                                   End If
                                               End Sub
-            AddHandler Grid.RowValidating, Sub(sender, e)
-                                               If Grid.Rows(e.RowIndex).IsNewRow Then Return
-                                               Dim args As New CancelableRowEventArgs(New UltraGridRow(Me, Grid.Rows(e.RowIndex)))
-                                               RaiseEvent BeforeRowUpdate(Me, args)
-                                               e.Cancel = args.Cancel
-                                           End Sub
+            AddHandler Grid.RowLeave, Sub(sender, e) CommitRow(Grid.Rows(e.RowIndex))
         End Sub
 
         ''' <summary>Shows the first table of a DataSet: a column for each of its columns, InitializeLayout, then
-        ''' a row for each of its rows (the row's Tag is the table's row it was loaded from).</summary>
+        ''' a row for each of its rows (the row's Tag is the table's row, each cell's Tag the value it was loaded with).</summary>
         Public Property DataSource As Object
             Get
                 Return source
@@ -448,7 +446,11 @@ Namespace Infragistics.Win.UltraWinGrid
                     Dim row As New DataGridViewRow With {.Tag = loaded}
                     row.CreateCells(Grid, loaded.ItemArray)
                     Grid.Rows.Add(row)
+                    For Each cell As DataGridViewCell In row.Cells
+                        cell.Tag = cell.Value
+                    Next
                 Next
+                Grid.Rows.Add()
             End Set
         End Property
 
@@ -459,8 +461,23 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
         End Property
 
+        ''' <summary>Writes a row left with changes to the data source, unless BeforeRowUpdate cancels it.</summary>
+        Private Sub CommitRow(ByVal Row As DataGridViewRow)
+            Dim table As DataTable = CType(source, DataSet).Tables(0)
+            Dim committed As DataRow = If(TryCast(Row.Tag, DataRow), table.NewRow())
+            Dim values() As Object = table.Columns.Cast(Of DataColumn)().Select(Function(c) If(Row.Cells(c.ColumnName).Value, DBNull.Value)).ToArray()
+            If values.SequenceEqual(committed.ItemArray) OrElse Row.Index = Grid.Rows.Count - 1 Then Return
+            Dim args As New CancelableRowEventArgs(New UltraGridRow(Me, Row))
+            RaiseEvent BeforeRowUpdate(Me, args)
+            If args.Cancel Then Return
+            committed.ItemArray = values
+            If Row.Tag Is Nothing Then table.Rows.Add(committed)
+            Row.Tag = committed
+        End Sub
+
         Friend Sub DeleteRow(ByVal Row As DataGridViewRow)
             Grid.Rows.Remove(Row)
+            If TypeOf Row.Tag Is DataRow Then CType(Row.Tag, DataRow).Delete()
             RaiseEvent AfterRowsDeleted(Me, EventArgs.Empty)
         End Sub
 

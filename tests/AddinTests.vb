@@ -48,21 +48,19 @@ Public Class AddinTests
 
     <Fact>
     Public Sub LogWritesOnlyLevelsWithinLogLevel()
-        Dim logFile As String = MoveItemsFaster.sAppPathEnviron & "\Log.txt"
-        File.Delete(logFile)
         ' An unreadable MoveTo.xml is logged at level Normal when the add-in loads, the empty
         ' drop-down that follows at level Minimal.
         File.WriteAllText(MoveItemsFaster.CONFIG_FILE, "<Profiles>")
         Using key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\EvvaVio\Outlook Move To")
             key.SetValue("LogLevel", 1)
             StartOutlook()
-            Assert.Contains("LoadResponseTypes", File.ReadAllText(logFile))
-            Assert.DoesNotContain("InitializeGrid", File.ReadAllText(logFile))
+            Assert.Contains("LoadResponseTypes", File.ReadAllText(LogFile))
+            Assert.DoesNotContain("InitializeGrid", File.ReadAllText(LogFile))
 
             key.DeleteValue("LogLevel")
             Explorer.Dispose()
             StartOutlook()
-            Assert.Contains("InitializeGrid", File.ReadAllText(logFile))
+            Assert.Contains("InitializeGrid", File.ReadAllText(LogFile))
         End Using
     End Sub
 

@@ -20,7 +20,14 @@ Public MustInherit Class HostTest
         Next
         Host.Host.Register(AddinFile, True)
         File.Delete(MoveItemsFaster.CONFIG_FILE)
+        File.Delete(LogFile)
     End Sub
+
+    Protected ReadOnly Property LogFile As String
+        Get
+            Return MoveItemsFaster.sAppPathEnviron & "\Log.txt"
+        End Get
+    End Property
 
     ''' <summary>Saves a shortcut to Mailbox\Name for each name, as the options page does.</summary>
     Protected Sub SaveShortcuts(ByVal ParamArray Names() As String)
@@ -59,7 +66,7 @@ Public MustInherit Class HostTest
         Return XDocument.Load(MoveItemsFaster.CONFIG_FILE).Descendants("Profile").Select(Function(p) p.Element("Name").Value & "=" & p.Element("Path").Value).ToArray()
     End Function
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
         If Explorer IsNot Nothing Then Explorer.Dispose()
         Host.Host.Register(AddinFile, False)
         Directory.Delete(MailRoot, True)

@@ -59,8 +59,7 @@ Public Class MoveTests
         Assert.Equal({"mail1.eml", "mail2.eml"}, ItemsIn("Archive"))
         Assert.Equal({"mail3.eml"}, ItemsIn("Inbox"))
         ' A handler attached once per update moves each item once: no failed second move is logged.
-        Dim logFile As String = MoveItemsFaster.sAppPathEnviron & "\Log.txt"
-        Assert.False(File.Exists(logFile) AndAlso File.ReadAllText(logFile).Contains("MoveItems"))
+        Assert.False(File.Exists(LogFile))
     End Sub
 
     <Fact>

@@ -12,7 +12,7 @@ Friend Module UserActions
     Public Sub WhenShown(ByVal Title As String, ByVal Act As Action(Of Form))
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
-                                   Dim shown As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.Text = Title)
+                                   Dim shown As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso Not f.IsDisposed AndAlso f.Text = Title)
                                    If shown Is Nothing Then Return
                                    timer.Stop()
                                    Act(shown)
@@ -52,7 +52,8 @@ Friend Module UserActions
         Grid.CurrentCell = Grid(Key, Row)
         Grid.BeginEdit(True)
         Grid.EditingControl.Text = Text
-        Grid.EndEdit()
+        Grid.NotifyCurrentCellDirty(True)
+        Grid.CurrentCell = Grid("Path", Row)
     End Sub
 
     ''' <summary>Clicks the button in the Key cell of the grid's Row.</summary>
