@@ -14,6 +14,11 @@ Public Class InstallTests
         Public Overrides Sub Rollback(ByVal savedState As IDictionary)
             RolledBack = True
         End Sub
+
+        ''' <summary>The first step of an install, as Mono's installutil runs it.</summary>
+        Public Sub BeforeInstall()
+            OnBeforeInstall(New Hashtable)
+        End Sub
     End Class
 
     <Fact>
@@ -21,7 +26,7 @@ Public Class InstallTests
         Dim installer As New WatchedInstaller
         WhenShown(TITLE, Sub(dialog) ClickButton(dialog, "Cancel"))
 
-        installer.Install(New Hashtable)
+        installer.BeforeInstall()
 
         Assert.True(installer.RolledBack)
     End Sub
