@@ -328,7 +328,7 @@ Namespace Infragistics.Win.UltraWinGrid
             End Get
         End Property
 
-        ''' <summary>The value the row was loaded with; DBNull for a row added since.</summary>
+        ''' <summary>The value the row was loaded with (a row added since: first committed with); else DBNull.</summary>
         Public ReadOnly Property OriginalValue As Object
             Get
                 Return If(cell.Tag, DBNull.Value)
@@ -471,7 +471,12 @@ Namespace Infragistics.Win.UltraWinGrid
             RaiseEvent BeforeRowUpdate(Me, args)
             If args.Cancel Then Return
             committed.ItemArray = values
-            If Row.Tag Is Nothing Then table.Rows.Add(committed)
+            If Row.Tag Is Nothing Then
+                table.Rows.Add(committed)
+                For Each cell As DataGridViewCell In Row.Cells
+                    cell.Tag = cell.Value
+                Next
+            End If
             Row.Tag = committed
         End Sub
 
