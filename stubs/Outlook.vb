@@ -182,7 +182,7 @@ Namespace Microsoft.Office.Interop.Outlook
         Private current As MAPIFolder
         Private ReadOnly toolbars As New Panel With {.Dock = DockStyle.Top, .Height = 0}
         Public ReadOnly Property CommandBars As New Core.CommandBars
-        Public ReadOnly FolderTree As New TreeView With {.Dock = DockStyle.Left, .Width = 200, .HideSelection = False}
+        Private ReadOnly folderTree As New TreeView With {.Dock = DockStyle.Left, .Width = 200, .HideSelection = False}
         Public ReadOnly ItemList As New ListView With {.Dock = DockStyle.Fill, .View = View.List, .HideSelection = False, .ContextMenuStrip = New ContextMenuStrip}
 
         Public Event FolderSwitch()
@@ -192,14 +192,15 @@ Namespace Microsoft.Office.Interop.Outlook
             Text = "Outlook"
             Size = New Size(800, 500)
             Dim contextMenu As Core.CommandBar = CommandBars.Add("Context Menu")
+            ' Its own entry; a command refreshes the view when it returns.
             contextMenu.BuiltIn.Add(New Core.CommandBarControl With {.Caption = "Refresh"})
             Dim tools As New ToolStripMenuItem("Tools")
             tools.DropDownItems.Add("Options...", Nothing, AddressOf ShowOptions)
             Dim menu As New MenuStrip
             menu.Items.Add(tools)
-            Controls.AddRange(New Control() {ItemList, FolderTree, toolbars, menu})
-            _NameSpace.ShowFolders(FolderTree.Nodes, OutlookApp.Session.Folders)
-            AddHandler FolderTree.AfterSelect, Sub(sender, e) CurrentFolder = CType(e.Node.Tag, MAPIFolder)
+            Controls.AddRange(New Control() {ItemList, folderTree, toolbars, menu})
+            _NameSpace.ShowFolders(folderTree.Nodes, OutlookApp.Session.Folders)
+            AddHandler folderTree.AfterSelect, Sub(sender, e) CurrentFolder = CType(e.Node.Tag, MAPIFolder)
             AddHandler ItemList.ContextMenuStrip.Opening, AddressOf ShowContextMenu
             current = If(OutlookApp.Session.GetDefaultFolder(OlDefaultFolders.olFolderInbox), OutlookApp.Session.Folders(0))
             AddHandler Load, Sub() RefreshView()
