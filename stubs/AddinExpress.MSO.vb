@@ -8,18 +8,14 @@ Namespace AddinExpress.MSO
     End Enum
 
     Public Enum ADXMsoBarPosition
-        msoBarLeft = 0
         msoBarTop = 1
     End Enum
 
     Public Enum ADXMsoButtonStyle
-        msoButtonIcon = 1
-        msoButtonCaption = 2
         msoButtonIconAndCaption = 3
     End Enum
 
     Public Enum ADXOLItemTypeAction
-        olNone = 0
         olEnable = 1
     End Enum
 
@@ -86,7 +82,6 @@ Namespace AddinExpress.MSO
 
         Public Sub OnDisconnection(ByVal RemoveMode As Integer, ByRef custom As Array)
             RemoveCommandBars()
-            RemoveHandler CType(HostApplication, Outlook._Application).OptionsPagesAdd, AddressOf AddPropertyPage
         End Sub
 
         Private Sub AddPropertyPage(ByVal Pages As Outlook.PropertyPages)
@@ -340,10 +335,6 @@ Namespace AddinExpress.MSO
 
     Public Class ADXCommandBarComboBox
         Inherits ADXCommandBarDropDownList
-
-        Public Sub New()
-            ControlObj.Type = Office.MsoControlType.msoControlComboBox
-        End Sub
     End Class
 
     ''' <summary>Outlook's events as the add-in module handles them.</summary>

@@ -202,20 +202,16 @@ Namespace Infragistics.Win.UltraWinGrid
         End Sub
     End Class
 
+    ''' <summary>A band's or column's header; a column's caption is its header text.</summary>
     Public Class HeaderBase
         Private ReadOnly column As DataGridViewColumn
-        Private text As String
 
         Friend Sub New(ByVal Column As DataGridViewColumn)
             Me.column = Column
         End Sub
 
-        Public Property Caption As String
-            Get
-                Return If(column Is Nothing, text, column.HeaderText)
-            End Get
+        Public WriteOnly Property Caption As String
             Set(ByVal value As String)
-                text = value
                 If column IsNot Nothing Then column.HeaderText = value
             End Set
         End Property

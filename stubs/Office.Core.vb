@@ -6,7 +6,6 @@ Namespace Microsoft.Office.Core
         msoControlButton = 1
         msoControlEdit = 2
         msoControlDropdown = 3
-        msoControlComboBox = 4
         msoControlPopup = 10
     End Enum
 
@@ -29,7 +28,6 @@ Namespace Microsoft.Office.Core
 
     Public Class CommandBar
         Public Property Name As String
-        Public Property Visible As Boolean = True
         Public ReadOnly Property Controls As New CommandBarControls
         ''' <summary>The bar's own entries, which Reset brings back.</summary>
         Public ReadOnly Property BuiltIn As New List(Of CommandBarControl)

@@ -233,7 +233,7 @@ Namespace Microsoft.Office.Interop.Outlook
             Next
             toolbars.Controls.Clear()
             For Each bar As Core.CommandBar In CommandBars
-                If bar.Name = "Context Menu" OrElse Not bar.Visible Then Continue For
+                If bar.Name = "Context Menu" Then Continue For
                 Dim strip As New ToolStrip With {.Text = bar.Name, .GripStyle = ToolStripGripStyle.Hidden, .Dock = DockStyle.Top}
                 AddItems(strip.Items, bar.Controls)
                 toolbars.Controls.Add(strip)

@@ -59,12 +59,8 @@ Friend Module UserActions
     ''' <summary>Clicks the button in the Key cell of the grid's Row.</summary>
     Public Sub ClickCell(ByVal Grid As DataGridView, ByVal Row As Integer, ByVal Key As String)
         Grid.CurrentCell = Grid(Key, Row)
-        Raise(Grid, "OnCellContentClick", New DataGridViewCellEventArgs(Grid.Columns(Key).Index, Row))
-    End Sub
-
-    ''' <summary>Raises a control's event through its protected On... method, as the control does for a user's action.</summary>
-    Public Sub Raise(ByVal Target As Control, ByVal Method As String, ByVal e As EventArgs)
-        Target.GetType().GetMethod(Method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(Target, {e})
+        ' Through the grid's protected OnCellContentClick, as a mouse click raises it.
+        GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Grid, {New DataGridViewCellEventArgs(Grid.Columns(Key).Index, Row)})
     End Sub
 
 End Module
