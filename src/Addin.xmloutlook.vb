@@ -292,8 +292,8 @@ Public Class AddinModule
                 objDestinationFolder = GetFolder(sDestinationFolderEntryId)
 
                 ' Outlook collections are 1-based. The selection is read again from the active
-                ' explorer on every pass.
-                For iCounter As Integer = 1 To OutlookApp.ActiveExplorer().Selection.Count
+                ' explorer on every pass, and each item moved leaves it, so it is walked from the end.
+                For iCounter As Integer = OutlookApp.ActiveExplorer().Selection.Count To 1 Step -1
                     OutlookApp.ActiveExplorer().Selection.Item(iCounter).Move(objDestinationFolder)
 
                 Next
@@ -402,7 +402,7 @@ Public Class AddinModule
                         Dim CtrlType As Type = New ADXCommandBarButton().GetType
                         Dim CtrlPopupType As Type = New ADXCommandBarPopup().GetType
 
-                        If Not objOutlookSelection Is Nothing And objOutlookSelection.Count > 0 Then
+                        If Not objOutlookSelection Is Nothing AndAlso objOutlookSelection.Count > 0 Then
 
                             ' update outlook context menu
 

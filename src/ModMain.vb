@@ -91,6 +91,8 @@ Module ModMain
         For iIter = 1 To oFolders.Length - 1
             oFolder = oFolder.Folders.Item(Trim(oFolders(iIter)))
         Next
+        ' A segment that is not found (a folder renamed or deleted) gives Nothing, not its parent.
+        If Err().Number <> 0 Then Return Nothing
 
         Return oFolder
 
@@ -143,6 +145,11 @@ Module ModMain
                 xmlTextWriter.Close()
             Catch ex As Exception
                 hfLogger.Log("GenerateXml", "Error while Initialize the xml file. Error returned was" & vbNewLine & ex.Message & vbNewLine & ex.StackTrace, Helper.Functions.[_2005].Logging.Logger.DetailLevel.Normal)
+                ' The file that this call created is closed and removed, not left open and half-written.
+                If Not xmlTextWriter Is Nothing Then
+                    xmlTextWriter.Close()
+                    File.Delete(CONFIG_FILE)
+                End If
             Finally
                 xmlTextWriter = Nothing
             End Try
@@ -219,7 +226,8 @@ Module ModMain
 
             Try
                 xmlDoc.Load(CONFIG_FILE)
-                For Each firstNode In xmlDoc.GetElementsByTagName("Name")
+                ' The Name elements are copied to a list first, as a delete changes the live list.
+                For Each firstNode In xmlDoc.GetElementsByTagName("Name").Cast(Of System.Xml.XmlNode)().ToList()
 
                     ' Reads the CDATA text. A Name element with no child throws, which ends the
                     ' scan and is logged.

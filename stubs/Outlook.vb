@@ -43,7 +43,7 @@ Namespace Microsoft.Office.Interop.Outlook
         End Property
 
         Public Function GetDefaultFolder(ByVal FolderType As OlDefaultFolders) As MAPIFolder
-            Return Folders(0).Folders("Inbox")
+            Return Folders(0).Folders.Find(Function(f) f.Name = "Inbox")
         End Function
 
         ''' <summary>Lets the user pick a folder; Nothing when the user cancels.</summary>
@@ -84,9 +84,10 @@ Namespace Microsoft.Office.Interop.Outlook
             Next
         End Sub
 
+        ''' <summary>The folder named Name; as in Outlook, an error when there is none.</summary>
         Default Public Overloads ReadOnly Property Item(ByVal Name As String) As MAPIFolder
             Get
-                Return Find(Function(f) f.Name = Name)
+                Return Me.First(Function(f) f.Name = Name)
             End Get
         End Property
     End Class
@@ -218,10 +219,10 @@ Namespace Microsoft.Office.Interop.Outlook
             End Set
         End Property
 
-        ''' <summary>The items selected in the list.</summary>
+        ''' <summary>The items selected in the list; as in Outlook, an item moved away leaves the selection.</summary>
         Public ReadOnly Property Selection As Selection
             Get
-                Return New Selection(From item As ListViewItem In ItemList.SelectedItems Select item.Tag)
+                Return New Selection(From item As ListViewItem In ItemList.SelectedItems Where File.Exists(CType(item.Tag, MailItem).DiskPath) Select item.Tag)
             End Get
         End Property
 

@@ -18,6 +18,7 @@ Public Class MoveTests
         SaveShortcuts("Projects", "Archive")
         StartOutlook()
         Toolbar().Controls(1).SetText("Archive")
+        ' Each item moved leaves the selection, as in Outlook.
         SelectItems("mail1.eml", "mail3.eml")
 
         Toolbar().Controls(2).Execute()
@@ -43,6 +44,20 @@ Public Class MoveTests
         Assert.Equal("Please select the items that you would like to move.", LastMessage)
 
         Assert.Empty(ItemsIn("Archive"))
+    End Sub
+
+    <Fact>
+    Public Sub ToolbarMovesNothingWhenTheShortcutsFolderIsGone()
+        SaveShortcuts("Archive")
+        StartOutlook()
+        Directory.Delete(Path.Combine(MailRoot, "Mailbox", "Archive"))
+        Toolbar().Controls(1).SetText("Archive")
+        SelectItems("mail1.eml")
+
+        Toolbar().Controls(2).Execute()
+
+        Assert.Equal({"mail1.eml", "mail2.eml", "mail3.eml"}, ItemsIn("Inbox"))
+        Assert.Empty(Directory.GetFiles(Path.Combine(MailRoot, "Mailbox")))
     End Sub
 
     <Fact>
