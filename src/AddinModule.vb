@@ -66,33 +66,33 @@ Public Class AddinModule
         '
         'AdxCommandBarButton1
         '
-        DirectCast(Me.AdxCommandBarButton1, AddinExpress.MSO.ADXCommandBarControl).ControlTag = "7c9d0913-7d20-4b4c-9e71-22898f077165"
+        Me.AdxCommandBarButton1.ControlTag = "7c9d0913-7d20-4b4c-9e71-22898f077165"
         Me.AdxCommandBarButton1.ImageTransparentColor = System.Drawing.Color.Transparent
-        DirectCast(Me.AdxCommandBarButton1, AddinExpress.MSO.ADXCommandBarControl).UpdateCounter = 2
+        Me.AdxCommandBarButton1.UpdateCounter = 2
         '
         'cmdbarMoveItemsFaster
         '
         Me.cmdbarMoveItemsFaster.CommandBarName = "GC Outlook Move Items"
         Me.cmdbarMoveItemsFaster.CommandBarTag = "20b3c5b7-197b-4258-9c7c-7689180d1191"
-        DirectCast(Me.cmdbarMoveItemsFaster.Controls, AddinExpress.MSO.ADXBaseControlCollection).Add(Me.cmdMoveTo)
-        DirectCast(Me.cmdbarMoveItemsFaster.Controls, AddinExpress.MSO.ADXBaseControlCollection).Add(Me.cmdddlMoveTo)
-        DirectCast(Me.cmdbarMoveItemsFaster.Controls, AddinExpress.MSO.ADXBaseControlCollection).Add(Me.cmdbtnMoveTo)
+        Me.cmdbarMoveItemsFaster.Controls.Add(Me.cmdMoveTo)
+        Me.cmdbarMoveItemsFaster.Controls.Add(Me.cmdddlMoveTo)
+        Me.cmdbarMoveItemsFaster.Controls.Add(Me.cmdbtnMoveTo)
         Me.cmdbarMoveItemsFaster.Position = AddinExpress.MSO.ADXMsoBarPosition.msoBarTop
         Me.cmdbarMoveItemsFaster.UpdateCounter = 12
         Me.cmdbarMoveItemsFaster.UseForRibbon = True
         '
         'cmdMoveTo
         '
-        DirectCast(Me.cmdMoveTo, AddinExpress.MSO.ADXCommandBarControl).BeginGroup = True
-        DirectCast(Me.cmdMoveTo, AddinExpress.MSO.ADXCommandBarControl).Caption = "Select Destination Folder"
-        DirectCast(Me.cmdMoveTo, AddinExpress.MSO.ADXCommandBarControl).ControlTag = "feda7c53-bf4f-4fd4-ae54-12c01d27aa95"
+        Me.cmdMoveTo.BeginGroup = True
+        Me.cmdMoveTo.Caption = "Select Destination Folder"
+        Me.cmdMoveTo.ControlTag = "feda7c53-bf4f-4fd4-ae54-12c01d27aa95"
         Me.cmdMoveTo.Image = 0
         Me.cmdMoveTo.ImageList = Me.imglstCmdBar
         Me.cmdMoveTo.ImageTransparentColor = System.Drawing.Color.Transparent
-        DirectCast(Me.cmdMoveTo, AddinExpress.MSO.ADXCommandBarControl).OlItemTypeAction = AddinExpress.MSO.ADXOLItemTypeAction.olEnable
+        Me.cmdMoveTo.OlItemTypeAction = AddinExpress.MSO.ADXOLItemTypeAction.olEnable
         Me.cmdMoveTo.Style = AddinExpress.MSO.ADXMsoButtonStyle.msoButtonIconAndCaption
-        DirectCast(Me.cmdMoveTo, AddinExpress.MSO.ADXCommandBarControl).TooltipText = "EvvaVio - E-Mail Move To v1.00"
-        DirectCast(Me.cmdMoveTo, AddinExpress.MSO.ADXCommandBarControl).UpdateCounter = 11
+        Me.cmdMoveTo.TooltipText = "EvvaVio - E-Mail Move To v1.00"
+        Me.cmdMoveTo.UpdateCounter = 11
         '
         'imglstCmdBar
         '
@@ -103,20 +103,20 @@ Public Class AddinModule
         '
         'cmdddlMoveTo
         '
-        DirectCast(Me.cmdddlMoveTo, AddinExpress.MSO.ADXCommandBarControl).ControlTag = "05fced69-3324-4785-85f4-3c0355ef5e1c"
+        Me.cmdddlMoveTo.ControlTag = "05fced69-3324-4785-85f4-3c0355ef5e1c"
         Me.cmdddlMoveTo.DropDownWidth = 140
-        DirectCast(Me.cmdddlMoveTo, AddinExpress.MSO.ADXCommandBarControl).UpdateCounter = 13
-        DirectCast(Me.cmdddlMoveTo, AddinExpress.MSO.ADXCommandBarControl).Width = 142
+        Me.cmdddlMoveTo.UpdateCounter = 13
+        Me.cmdddlMoveTo.Width = 142
         '
         'cmdbtnMoveTo
         '
-        DirectCast(Me.cmdbtnMoveTo, AddinExpress.MSO.ADXCommandBarControl).Caption = "Move "
-        DirectCast(Me.cmdbtnMoveTo, AddinExpress.MSO.ADXCommandBarControl).ControlTag = "b48d30d7-7f8e-4b32-bdc7-49a217286183"
+        Me.cmdbtnMoveTo.Caption = "Move "
+        Me.cmdbtnMoveTo.ControlTag = "b48d30d7-7f8e-4b32-bdc7-49a217286183"
         Me.cmdbtnMoveTo.Image = 1
         Me.cmdbtnMoveTo.ImageList = Me.imglstCmdBar
         Me.cmdbtnMoveTo.ImageTransparentColor = System.Drawing.Color.Transparent
         Me.cmdbtnMoveTo.Style = AddinExpress.MSO.ADXMsoButtonStyle.msoButtonIconAndCaption
-        DirectCast(Me.cmdbtnMoveTo, AddinExpress.MSO.ADXCommandBarControl).UpdateCounter = 6
+        Me.cmdbtnMoveTo.UpdateCounter = 6
         '
         'AddinModule
         '
@@ -399,8 +399,8 @@ Public Class AddinModule
                         End Try
 
                         Dim CtrlCont As Office.CommandBar = Nothing
-                        Dim CtrlType As Type = New ADXCommandBarButton().GetType
-                        Dim CtrlPopupType As Type = New ADXCommandBarPopup().GetType
+                        Dim CtrlType As Type = GetType(ADXCommandBarButton)
+                        Dim CtrlPopupType As Type = GetType(ADXCommandBarPopup)
 
                         If Not objOutlookSelection Is Nothing AndAlso objOutlookSelection.Count > 0 Then
 
