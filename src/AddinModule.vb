@@ -183,7 +183,7 @@ Public Class AddinModule
     Private Sub AddinModule_AddinStartupComplete(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.AddinStartupComplete
         On Error Resume Next
         ' Fills the drop-down once Outlook has finished loading the add-in.
-        Call LoadResponseTypes()
+        Call LoadDestinationFolders()
     End Sub
 #End Region 'Addin Express Module Events
 
@@ -275,7 +275,7 @@ Public Class AddinModule
             Dim objXmlDocument As System.Xml.XmlDocument
             objXmlDocument = New System.Xml.XmlDocument
 
-            Dim sDestinationFolderEntryId As String = ""
+            Dim sDestinationFolderPath As String = ""
             Dim objDestinationFolder As Outlook.MAPIFolder
 
             ' Single quotes are doubled so that a folder name containing an apostrophe still forms
@@ -285,11 +285,11 @@ Public Class AddinModule
 
             ' If no profile has this name, nothing is moved and the user sees no message.
             If dsFolderList.Tables("Profile").DefaultView.Count <> 0 Then
-                ' Column 1 of the Profile row holds the folder entry id. If several profiles share
+                ' Column 1 of the Profile row holds the folder path. If several profiles share
                 ' a name, only the first match is used.
-                sDestinationFolderEntryId = dsFolderList.Tables("Profile").DefaultView(0).Item(1).ToString
+                sDestinationFolderPath = dsFolderList.Tables("Profile").DefaultView(0).Item(1).ToString
 
-                objDestinationFolder = GetFolder(sDestinationFolderEntryId)
+                objDestinationFolder = GetFolder(sDestinationFolderPath)
 
                 ' Outlook collections are 1-based. The selection is read again from the active
                 ' explorer on every pass, and each item moved leaves it, so it is walked from the end.
@@ -327,7 +327,7 @@ Public Class AddinModule
 
 #Region "Add a custom toolbar button, drop down listbox"
 
-    Public Sub LoadResponseTypes()
+    Public Sub LoadDestinationFolders()
 
         Try
             ' The list is cleared first because this runs on startup and on every folder switch.
@@ -341,14 +341,14 @@ Public Class AddinModule
                 Try
                     Me.cmdddlMoveTo.Items.Add(dsFolderList.Tables("Profile").Rows(ictr).Item("Name").ToString)
                 Catch ex As Exception
-                    hfLogger.Log("LoadResponseTypes", "Error while items add in the dropdown. Error returned was" & vbNewLine & ex.Message & vbNewLine & ex.StackTrace, Logger.DetailLevel.Minimal)
+                    hfLogger.Log("LoadDestinationFolders", "Error while items add in the dropdown. Error returned was" & vbNewLine & ex.Message & vbNewLine & ex.StackTrace, Logger.DetailLevel.Minimal)
                 End Try
 
             Next
 
 
         Catch ex As Exception
-            hfLogger.Log("LoadResponseTypes", "Error while loading destination folders. Error returned was" & vbNewLine & ex.Message & vbNewLine & ex.StackTrace, Logger.DetailLevel.Minimal)
+            hfLogger.Log("LoadDestinationFolders", "Error while loading destination folders. Error returned was" & vbNewLine & ex.Message & vbNewLine & ex.StackTrace, Logger.DetailLevel.Minimal)
         End Try
     End Sub
 
@@ -367,7 +367,7 @@ Public Class AddinModule
     ''' Refreshes the drop-down whenever the user changes folders.
     ''' </summary>
     Private Sub adxOutlookEvents_ExplorerFolderSwitch(ByVal sender As Object, ByVal explorer As Object) Handles adxOutlookEvents.ExplorerFolderSwitch
-        LoadResponseTypes()
+        LoadDestinationFolders()
     End Sub
 
     Private Sub adxOutlookEvents_CommandBarsUpdate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles adxOutlookEvents.CommandBarsUpdate

@@ -121,7 +121,7 @@ Public Class ppMoveItemsFaster
 
         ' Shortcuts are reloaded after every cell button click, including a cancelled delete or a
         ' caught error.
-        objAddIn.LoadResponseTypes()
+        objAddIn.LoadDestinationFolders()
     End Sub
 
     Private Sub ugFolderPath_InitializeLayout(ByVal sender As Object, ByVal e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs) Handles ugFolderPath.InitializeLayout

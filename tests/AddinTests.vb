@@ -54,7 +54,7 @@ Public Class AddinTests
         Using key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\EvvaVio\Outlook Move To")
             key.SetValue("LogLevel", 1)
             StartOutlook()
-            Assert.Contains("LoadResponseTypes", File.ReadAllText(LogFile))
+            Assert.Contains("LoadDestinationFolders", File.ReadAllText(LogFile))
             Assert.DoesNotContain("InitializeGrid", File.ReadAllText(LogFile))
 
             key.DeleteValue("LogLevel")
