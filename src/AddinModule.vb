@@ -271,9 +271,6 @@ Public Class AddinModule
 
         Try
 
-            Dim oRootNode As System.Xml.XmlNode
-            Dim objXmlDocument As System.Xml.XmlDocument
-            objXmlDocument = New System.Xml.XmlDocument
 
             Dim sDestinationFolderPath As String = ""
             Dim objDestinationFolder As Outlook.MAPIFolder
@@ -301,8 +298,6 @@ Public Class AddinModule
             End If
             dsFolderList.Tables("Profile").DefaultView.RowFilter = ""
             objDestinationFolder = Nothing
-            oRootNode = Nothing
-            objXmlDocument = Nothing
 
         Catch ex As Exception
             ' Failures are only logged. The user gets no message, and items moved before the
