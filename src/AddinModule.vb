@@ -168,7 +168,7 @@ Public Class AddinModule
         On Error Resume Next
         ' Errors here are skipped so that a missing registry value or log problem does not stop
         ' the add-in from loading. The log level comes from the registry and defaults to All.
-        hfLogger.InitializeLog(sAppPathEnviron & "\Log.txt", CInt(hfRegistry.ReadValue("Software\EvvaVio\Outlook Move To", "LogLevel", CInt(Logger.DetailLevel.All))), 10000)
+        hfLogger.InitializeLog(sAppPathEnviron & "\Log.txt", CInt(hfRegistry.ReadValue(REGISTRY_PATH, LOG_LEVEL, CInt(Logger.DetailLevel.All))), 10000)
 
         ' Creates the per-user application folder on first run.
         If System.IO.Directory.Exists(sAppPathEnviron) = False Then
@@ -259,13 +259,13 @@ Public Class AddinModule
 
         ' An empty name stops here with a prompt, before any Outlook call.
         If DestinationProfile = "" Then
-            MessageBox.Show("Please select the destination folder that you would like to move to.", "E-Mail Move To by www.EvvaVio.com - v1.00", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            MessageBox.Show("Please select the destination folder that you would like to move to.", PROJECT_CAPTION, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
         End If
 
         ' With nothing selected, the user is prompted and nothing is moved.
         If OutlookApp.ActiveExplorer().Selection.Count = 0 Then
-            MessageBox.Show("Please select the items that you would like to move.", "E-Mail Move To by www.EvvaVio.com - v1.00", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            MessageBox.Show("Please select the items that you would like to move.", PROJECT_CAPTION, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Exit Sub
         End If
 

@@ -100,7 +100,7 @@ Public Class ppMoveItemsFaster
 
             Try
 
-                If MessageBox.Show("Do you wish to delete this profile?", "E-Mail Move To by www.EvvaVio.com - v1.00", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
+                If MessageBox.Show("Do you wish to delete this profile?", PROJECT_CAPTION, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
 
                     ' If no node matches the current name, the delete falls back to the name the
                     ' row was loaded with.
