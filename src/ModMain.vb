@@ -108,7 +108,7 @@ Module ModMain
 
         ' Check whether config file exists
         If Not File.Exists(CONFIG_FILE) Then ' Not Exist - Create New File then
-            Dim xmlTextWriter As System.Xml.XmlTextWriter
+            Dim xmlTextWriter As System.Xml.XmlTextWriter = Nothing
 
             Try
                 xmlTextWriter = New System.Xml.XmlTextWriter(CONFIG_FILE, System.Text.Encoding.UTF8)

@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-''' <summary>Jobs 1, 2, 5 and 8: registration, loading in Outlook, folder switch, logging.</summary>
+''' <summary>Registration, loading in Outlook, folder switch, logging.</summary>
 Public Class AddinTests
     Inherits HostTest
 

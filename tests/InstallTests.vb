@@ -1,7 +1,7 @@
 Imports MoveItemsFaster.RegistrationForm
 Imports SeriousBit.Licensing
 
-''' <summary>Job 7: the registration dialog shown before install, and the rollback when it is cancelled.</summary>
+''' <summary>The registration dialog shown before install, and the rollback when it is cancelled.</summary>
 Public Class InstallTests
 
     Private Const TITLE As String = "Register E-Mail Move To"
@@ -16,7 +16,7 @@ Public Class InstallTests
         End Sub
 
         ''' <summary>The first step of an install, as Mono's installutil runs it.</summary>
-        Public Sub BeforeInstall()
+        Public Sub RunBeforeInstall()
             OnBeforeInstall(New Hashtable)
         End Sub
     End Class
@@ -26,7 +26,7 @@ Public Class InstallTests
         Dim installer As New WatchedInstaller
         WhenShown(TITLE, Sub(dialog) ClickButton(dialog, "Cancel"))
 
-        installer.BeforeInstall()
+        installer.RunBeforeInstall()
 
         Assert.True(installer.RolledBack)
     End Sub

@@ -1,4 +1,4 @@
-''' <summary>Jobs 3 and 4: moving the selected items with the toolbar and with the context menu.</summary>
+''' <summary>Moving the selected items with the toolbar and with the context menu.</summary>
 Public Class MoveTests
     Inherits HostTest
 

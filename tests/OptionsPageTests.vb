@@ -1,4 +1,4 @@
-''' <summary>Job 6: the "E-Mail Move To" options page adds, changes and deletes shortcuts.</summary>
+''' <summary>The "E-Mail Move To" options page adds, changes and deletes shortcuts.</summary>
 Public Class OptionsPageTests
     Inherits HostTest
 
