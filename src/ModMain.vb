@@ -18,9 +18,9 @@ Module ModMain
     ''' </summary>
     Public CONFIG_FILE As String = sAppPathEnviron & "\MoveTo.xml"
 
-    Public hfLogger As New Helper.Functions.[_2005].Logging.Logger
-    Public hfErrorDisplay As New Helper.Functions.[_2005].ErrorDetail.DisplayError
-    Public hfRegistry As New Helper.Functions.[_2005].RegistryInterface.RegistryInterface(Helper.Functions.[_2005].RegistryInterface.RegistryInterface.RegistryType.CurrentUser)
+    Public hfLogger As New Helper.Functions._2005.Logging.Logger
+    Public hfErrorDisplay As New Helper.Functions._2005.ErrorDetail.DisplayError
+    Public hfRegistry As New Helper.Functions._2005.RegistryInterface.RegistryInterface(Helper.Functions._2005.RegistryInterface.RegistryInterface.RegistryType.CurrentUser)
 
     Public dsFolderList As New DataSet
 
@@ -144,7 +144,7 @@ Module ModMain
 
                 xmlTextWriter.Close()
             Catch ex As Exception
-                hfLogger.Log("GenerateXml", "Error while Initialize the xml file. Error returned was" & vbNewLine & ex.Message & vbNewLine & ex.StackTrace, Helper.Functions.[_2005].Logging.Logger.DetailLevel.Normal)
+                hfLogger.Log("GenerateXml", "Error while Initialize the xml file. Error returned was" & vbNewLine & ex.Message & vbNewLine & ex.StackTrace, Helper.Functions._2005.Logging.Logger.DetailLevel.Normal)
                 ' The file that this call created is closed and removed, not left open and half-written.
                 If Not xmlTextWriter Is Nothing Then
                     xmlTextWriter.Close()
@@ -189,7 +189,7 @@ Module ModMain
 
                 xmlDoc.Save(CONFIG_FILE)
             Catch ex As Exception
-                hfLogger.Log("GenerateXml", "Error while add data to xml file. Error returned was" & vbNewLine & ex.Message & vbNewLine & ex.StackTrace, Helper.Functions.[_2005].Logging.Logger.DetailLevel.Normal)
+                hfLogger.Log("GenerateXml", "Error while add data to xml file. Error returned was" & vbNewLine & ex.Message & vbNewLine & ex.StackTrace, Helper.Functions._2005.Logging.Logger.DetailLevel.Normal)
             Finally
                 xmlDoc = Nothing
                 rootNode = Nothing
@@ -255,7 +255,7 @@ Module ModMain
                 Next
 
             Catch ex As Exception
-                hfLogger.Log("UpdateXmlNode", "Error while updating the data to xml . Error returned was" & vbNewLine & ex.Message & vbNewLine & ex.StackTrace, Helper.Functions.[_2005].Logging.Logger.DetailLevel.Normal)
+                hfLogger.Log("UpdateXmlNode", "Error while updating the data to xml . Error returned was" & vbNewLine & ex.Message & vbNewLine & ex.StackTrace, Helper.Functions._2005.Logging.Logger.DetailLevel.Normal)
             Finally
                 xmlDoc = Nothing
             End Try
@@ -281,7 +281,7 @@ Module ModMain
                 dsFolderList.ReadXml(CONFIG_FILE) 'read xml.
             End If
         Catch ex As Exception
-            hfLogger.Log("InitializeGrid", "Error occured when initialize the grid.Error returned was " & ex.Message & vbNewLine & ex.StackTrace, Helper.Functions.[_2005].Logging.Logger.DetailLevel.Normal)
+            hfLogger.Log("InitializeGrid", "Error occured when initialize the grid.Error returned was " & ex.Message & vbNewLine & ex.StackTrace, Helper.Functions._2005.Logging.Logger.DetailLevel.Normal)
         End Try
     End Sub
 End Module
