@@ -376,11 +376,6 @@ Namespace Infragistics.Win.UltraWinGrid
 
     Public Class CancelableRowEventArgs
         Inherits CancelEventArgs
-        Public ReadOnly Row As UltraGridRow
-
-        Friend Sub New(ByVal Row As UltraGridRow)
-            Me.Row = Row
-        End Sub
     End Class
 
     ''' <summary>The grid: a DataGridView showing the first table of the DataSet given as DataSource.</summary>
@@ -463,7 +458,7 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim committed As DataRow = If(TryCast(Row.Tag, DataRow), table.NewRow())
             Dim values() As Object = table.Columns.Cast(Of DataColumn)().Select(Function(c) If(Row.Cells(c.ColumnName).Value, DBNull.Value)).ToArray()
             If values.SequenceEqual(committed.ItemArray) OrElse Row.Index = Grid.Rows.Count - 1 Then Return
-            Dim args As New CancelableRowEventArgs(New UltraGridRow(Me, Row))
+            Dim args As New CancelableRowEventArgs
             RaiseEvent BeforeRowUpdate(Me, args)
             If args.Cancel Then Return
             committed.ItemArray = values
