@@ -91,7 +91,7 @@ Module ModMain
         For iIter = 1 To oFolders.Length - 1
             oFolder = oFolder.Folders.Item(Trim(oFolders(iIter)))
         Next
-        ' A segment that is not found (a folder renamed or deleted) gives Nothing, not its parent.
+        ' A segment that is not found (a folder renamed or deleted) gives Nothing.
         If Err().Number <> 0 Then Return Nothing
 
         Return oFolder
@@ -145,7 +145,7 @@ Module ModMain
                 xmlTextWriter.Close()
             Catch ex As Exception
                 hfLogger.Log("GenerateXml", "Error while Initialize the xml file. Error returned was" & vbNewLine & ex.Message & vbNewLine & ex.StackTrace, Helper.Functions._2005.Logging.Logger.DetailLevel.Normal)
-                ' The file that this call created is closed and removed, not left open and half-written.
+                ' The file that this call created is closed and removed.
                 If Not xmlTextWriter Is Nothing Then
                     xmlTextWriter.Close()
                     File.Delete(CONFIG_FILE)
